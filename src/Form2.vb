@@ -496,7 +496,6 @@ Public Class Form2
         Label1.BackColor = Drawing.Color.FromArgb(255, kolorgracz1)
         Label2.BackColor = Drawing.Color.FromArgb(30, kolorgracz2)
         RysujBoisko()
-        Button1.Visible = False
         ' Application.Restart starts a new process, so no game state is reset here.
         If Button1.Text = "Restart" Then
             Application.Restart()

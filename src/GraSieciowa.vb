@@ -425,7 +425,7 @@ Public Class GraSieciowa
 
             uzyskaneDane = ConnectSendReceive(unicode.GetBytes("9991" & "#"), adresIpKlienta, gport)
 
-            Do While (uzyskaneDane.Length <= 0)
+            Do While uzyskaneDane Is Nothing OrElse uzyskaneDane.Length <= 0
                 uzyskaneDane = ConnectSendReceive(unicode.GetBytes("9991" & "#"), adresIpKlienta, gport)
 
             Loop
@@ -611,7 +611,9 @@ Public Class GraSieciowa
                 listaLokalizacjiaSpecjalna(k - 2).Enabled = False
             End If
 
-            listaLokalizacjiaSpecjalna(k + 2).Enabled = False
+            If k + 2 < listaLokalizacjiaSpecjalna.Count Then
+                listaLokalizacjiaSpecjalna(k + 2).Enabled = False
+            End If
 
             listaLokalizacjiaSpecjalna(k - 1).Enabled = False
             listaLokalizacjiaSpecjalna(k + 1).Enabled = False

@@ -1,0 +1,132 @@
+Imports System.Threading
+
+''' <summary>
+''' Gra sieciowa: okno GraSieciowa na tym komputerze, a test jest drugim komputerem po TCP na pętli
+''' zwrotnej (127.0.0.1 i 127.0.0.2, ten sam port).
+''' </summary>
+Public Class SiecTesty
+    Implements IDisposable
+    Private ReadOnly port As Integer = NowyPort()
+    Private ja As DrugiKomputer
+
+    ''' <summary>
+    ''' Ruch strony, która ma kolej: własny to kliknięcie w odblokowany punkt (gra wysyła kod ruchu),
+    ''' ruch drugiego komputera przychodzi jego kodem. Każdy rysuje jedną linię do tego punktu.
+    ''' </summary>
+    Private Sub Ruchy(gra As GraSieciowa, ParamArray nazwy As String())
+        For Each nazwa In nazwy
+            Dim p = Punkt(gra, nazwa)
+            Assert.True(p.Enabled, nazwa)
+            Dim ile = Linie(gra).Count
+            Dim mojRuch = Pole(Of Boolean)(gra, "gracz") = gra.serwerczynie
+            Dim kod = If(nazwa = "gol1", "7566#", If(nazwa = "gol2", "7567#", If(mojRuch = gra.serwerczynie, "7565#", "7564#"))) & nazwa
+            If mojRuch Then
+                Zdarzenie(p, "OnClick", EventArgs.Empty)
+                Assert.True(ja.Dostal(kod), kod)
+            Else
+                ja.Wyslij(kod)
+            End If
+            Assert.True(Czekaj(Function() Linie(gra).Count = ile + 1), nazwa)
+            Assert.Same(p, Linie(gra).Last().Item2)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Ruchy_w_obie_strony_ruch_przy_rogu_i_gol_gospodarza()
+        ja = New DrugiKomputer(port)
+        Using d As New Dialogi
+            Dim gra = NowaGra(True, port)
+            Ruchy(gra, "panL_75", "panL_86", "panL_97", "panL_107", "panL_117", "panL_106", "panL_105", "panL_115", "gol2")
+            Assert.Equal({"Wygrał Ala !!"}, d.Komunikaty)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Gol_drugiego_komputera_w_lewej_bramce()
+        ja = New DrugiKomputer(port)
+        Using d As New Dialogi
+            Dim gra = NowaGra(True, port)
+            Ruchy(gra, "panL_54", "panL_44", "panL_34", "panL_24", "panL_14", "gol1")
+            Assert.Equal({"Wygrał Ola !!"}, d.Komunikaty)
+        End Using
+    End Sub
+
+    ''' <summary>Dołączający czeka, aż gospodarz odpowie, potem gospodarz zaczyna.</summary>
+    <Fact>
+    Public Sub Dolaczajacy_czeka_na_gospodarza_ktory_zaczyna()
+        Dim poczatek = DateTime.Now
+        Dim gospodarz As New Thread(Sub()
+                                        Thread.Sleep(1500)
+                                        ja = New DrugiKomputer(port)
+                                    End Sub)
+        gospodarz.Start()
+        Dim gra = NowaGra(False, port)
+        Assert.True(DateTime.Now - poczatek > TimeSpan.FromSeconds(1.4))
+        Assert.Contains("9991#", ja.Odebrane)
+        Assert.Equal({"Ola", "Ala"}, {gra.Label1.Text, gra.Label2.Text})
+        Zdarzenie(Punkt(gra, "panL_74"), "OnClick", EventArgs.Empty)
+        Assert.Empty(Linie(gra))
+        Ruchy(gra, "panL_74", "panL_84")
+    End Sub
+
+    <Fact>
+    Public Sub Czat_w_obie_strony()
+        ja = New DrugiKomputer(port)
+        Dim gra = NowaGra(True, port)
+        gra.TextBox3.Text = "cześć"
+        gra.Button2.PerformClick()
+        Assert.True(ja.Dostal("Ala: cześć"))
+        gra.TextBox3.Text = "gramy?"
+        Zdarzenie(gra.TextBox3, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.True(ja.Dostal("Ala: gramy?"))
+        Assert.Equal("", gra.TextBox3.Text)
+        ja.Wyslij("Ola: tak")
+        Assert.True(Czekaj(Function() gra.TextBox2.Text.Contains("Ola: tak")))
+        Assert.Contains("Ala: cześć" & vbCrLf & "Ala: gramy?" & vbCrLf, gra.TextBox2.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Poddanie_w_obie_strony()
+        ja = New DrugiKomputer(port)
+        Using d As New Dialogi With {.Odpowiedz = DialogResult.Yes}
+            Dim gra = NowaGra(True, port)
+            gra.Button3.PerformClick()
+            Assert.True(ja.Dostal("@$%#$%9899#"))
+            Assert.True(gra.Panel3.Visible)
+            Assert.Equal("Gracz Ola zwyciężył!", gra.Label2.Text)
+            ja.Wyslij("@$%#$%9899#")
+            Assert.True(Czekaj(Function() gra.Label2.Text = "Gracz Ola poddał grę. Zwyciężyłeś!"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Wyjscie_przeciwnika_i_zamkniecie_okna()
+        ja = New DrugiKomputer(port)
+        Using d As New Dialogi
+            Dim gra = NowaGra(True, port)
+            ja.Wyslij("@!!!!#")
+            Assert.True(Czekaj(Function() d.Komunikaty.Contains("Gracz Ola opuścił grę.")))
+            Assert.False(gra.Button2.Enabled Or gra.TextBox3.Enabled)
+            gra.Close()
+            Assert.True(ja.Dostal("@!!!!#"))
+            Assert.True(Form2Testy.Menu().Visible)
+        End Using
+    End Sub
+
+    ''' <summary>Po upływie czasu na ruch gra sama wykonuje losowy dozwolony ruch za stronę, która ma kolej.</summary>
+    <Fact>
+    Public Sub Koniec_czasu_robi_losowy_ruch()
+        ja = New DrugiKomputer(port)
+        Dim gra = NowaGra(True, port, czas:=1)
+        Assert.True(Czekaj(Function() Linie(gra).Count = 1))
+        Dim cel = Linie(gra)(0).Item2
+        Assert.True(ja.Dostal("7565#" & cel.Name))
+        Assert.InRange(Math.Abs(cel.Left - Punkt(gra, "panL_64").Left), 0, 49)
+        Assert.InRange(Math.Abs(cel.Top - Punkt(gra, "panL_64").Top), 0, 49)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ZamknijOkna()
+        ja?.Dispose()
+    End Sub
+End Class
