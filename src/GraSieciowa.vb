@@ -1062,8 +1062,8 @@ Public Class GraSieciowa
             wyslijwiadomosc("@$%#$%9899#")
             Timer2.Stop()
             koniecgryPoddalsie = True
-            Panel_glowny.Controls.Add(Panel3)
             If serwerczynie = True Then
+                Panel_glowny.Controls.Add(Panel3)
 
                 Panel3.Location = New Point((Panel_glowny.Width - Panel3.Width) / 2, (Panel_glowny.Height - Panel3.Height) / 2)
                 Panel3.Visible = True
@@ -1071,11 +1071,13 @@ Public Class GraSieciowa
                 Panel3.BackColor = kolorGracz2
                 Me.BackColor = kolorGracz2
             Else
+                Panel_glowny.Controls.Add(Panel2)
                 Panel2.Location = New Point((Panel_glowny.Width - Panel3.Width) / 2, (Panel_glowny.Height - Panel3.Height) / 2)
                 Panel2.Visible = True
                 Label1.Text = "Gracz " & ksywkaPrzeciwnika & " zwyciężył!"
                 Panel2.BackColor = kolorGracz1
                 Me.BackColor = kolorGracz1
+                Panel2.BringToFront()
             End If
 
             Panel3.BringToFront()

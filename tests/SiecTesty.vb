@@ -85,15 +85,19 @@ Public Class SiecTesty
         Assert.Contains("Ala: cześć" & vbCrLf & "Ala: gramy?" & vbCrLf, gra.TextBox2.Text)
     End Sub
 
-    <Fact>
-    Public Sub Poddanie_w_obie_strony()
+    ''' <summary>Kto się poddał, widzi na środku boiska, kto wygrał; drugi komputer widzi, że wygrał.</summary>
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub Poddanie_w_obie_strony(serwer As Boolean)
         ja = New DrugiKomputer(port)
         Using d As New Dialogi With {.Odpowiedz = DialogResult.Yes}
-            Dim gra = NowaGra(True, port)
+            Dim gra = NowaGra(serwer, port)
             gra.Button3.PerformClick()
             Assert.True(ja.Dostal("@$%#$%9899#"))
-            Assert.True(gra.Panel3.Visible)
-            Assert.Equal("Gracz Ola zwyciężył!", gra.Label2.Text)
+            Dim napis = If(serwer, gra.Label2, gra.Label1)
+            Assert.Equal("Gracz Ola zwyciężył!", napis.Text)
+            Assert.Same(napis.Parent, gra.Panel_glowny.GetChildAtPoint(New Point(gra.Panel_glowny.Width \ 2, gra.Panel_glowny.Height \ 2)))
             ja.Wyslij("@$%#$%9899#")
             Assert.True(Czekaj(Function() gra.Label2.Text = "Gracz Ola poddał grę. Zwyciężyłeś!"))
         End Using
