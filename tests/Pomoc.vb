@@ -136,9 +136,11 @@ Friend Module Pomoc
         Return gra
     End Function
 
+    ''' <summary>Zamyka wszystkie okna, także menu, które zamknięcie okna gry pokazuje znowu.</summary>
     Public Sub ZamknijOkna()
-        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-            f.Close()
+        For i = 1 To 20
+            If Application.OpenForms.Count = 0 Then Exit Sub
+            Application.OpenForms(0).Close()
         Next
     End Sub
 
