@@ -15,8 +15,6 @@ Namespace My.Resources
 
         Private resourceMan As Global.System.Resources.ResourceManager
 
-        Private resourceCulture As Global.System.Globalization.CultureInfo
-
         Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
@@ -26,36 +24,27 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend Property Culture() As Global.System.Globalization.CultureInfo
-            Get
-                Return resourceCulture
-            End Get
-            Set(ByVal value As Global.System.Globalization.CultureInfo)
-                resourceCulture = value
-            End Set
-        End Property
-
         Friend ReadOnly Property pilkarzyki4() As Global.System.Drawing.Bitmap
             Get
-                Return CType(ResourceManager.GetObject("pilkarzyki4", resourceCulture), Global.System.Drawing.Bitmap)
+                Return CType(ResourceManager.GetObject("pilkarzyki4"), Global.System.Drawing.Bitmap)
             End Get
         End Property
 
         Friend ReadOnly Property ledCornerRed() As Global.System.Drawing.Bitmap
             Get
-                Return CType(ResourceManager.GetObject("ledCornerRed", resourceCulture), Global.System.Drawing.Bitmap)
+                Return CType(ResourceManager.GetObject("ledCornerRed"), Global.System.Drawing.Bitmap)
             End Get
         End Property
 
         Friend ReadOnly Property ledCornerOrange() As Global.System.Drawing.Bitmap
             Get
-                Return CType(ResourceManager.GetObject("ledCornerOrange", resourceCulture), Global.System.Drawing.Bitmap)
+                Return CType(ResourceManager.GetObject("ledCornerOrange"), Global.System.Drawing.Bitmap)
             End Get
         End Property
 
         Friend ReadOnly Property ledCornerGreen() As Global.System.Drawing.Bitmap
             Get
-                Return CType(ResourceManager.GetObject("ledCornerGreen", resourceCulture), Global.System.Drawing.Bitmap)
+                Return CType(ResourceManager.GetObject("ledCornerGreen"), Global.System.Drawing.Bitmap)
             End Get
         End Property
     End Module
