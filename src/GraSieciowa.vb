@@ -287,6 +287,10 @@ Public Class GraSieciowa
             gListening = False
             Panel5.BackgroundImage = My.Resources.ledCornerRed
 
+        ElseIf pStringData.Contains("9991#") Then
+            If granaczas = True Then
+                Timer2.Start()
+            End If
         Else
 
             Me.TextBox2.AppendText(pStringData & vbCrLf)
@@ -457,7 +461,7 @@ Public Class GraSieciowa
 
         Label1.BackColor = Color.FromArgb(255, kolorGracz1)
         Label2.BackColor = Color.FromArgb(30, kolorGracz2)
-        If granaczas = True Then
+        If granaczas = True And serwerczynie = False Then
             Timer2.Start()
         End If
     End Sub
@@ -1140,6 +1144,8 @@ Public Class GraSieciowa
                     End If
 
                 End If
+                Label4.Text = czasNaRuch
+                Timer2.Start()
             End If
 
         End If

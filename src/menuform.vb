@@ -51,7 +51,8 @@ Public Class menuform
         gra.ksywkaPrzeciwnika = TextBox2.Text
         gra.adresIpKlienta = TextBox3.Text
         gra.gport = NumericUpDown1.Value
-        gra.czasNaRuch = NumericUpDown2.Value
+        'Text, nie Value: Mono pomija w Value pierwszą zmianę tekstu (np. wpisane samo "2" w miejsce "0")
+        gra.czasNaRuch = Val(NumericUpDown2.Text)
         gra.serwerczynie = serwer
         gra.gListeningSocket = gniazdo
         gra.Show()

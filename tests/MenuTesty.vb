@@ -38,7 +38,7 @@ Public Class MenuTesty
         menu.TextBox2.Text = "Ola"
         menu.TextBox3.Text = "::1"
         menu.NumericUpDown1.Value = port
-        menu.NumericUpDown2.Value = 7
+        menu.NumericUpDown2.Text = "7"
         menu.Button2.PerformClick()
         Dim gra = Application.OpenForms.OfType(Of GraSieciowa)().Single()
         Assert.False(menu.Visible)

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
@@ -117,20 +118,51 @@ Public Class SiecTesty
         End Using
     End Sub
 
-    ''' <summary>Po upływie czasu na ruch gra sama wykonuje losowy dozwolony ruch za stronę, która ma kolej.</summary>
+    ''' <summary>
+    ''' Zegar gospodarza rusza, gdy drugi komputer dołączy ("9991#", którego nie ma w czacie); po upływie
+    ''' czasu na ruch gra sama wykonuje losowy dozwolony ruch za stronę, która ma kolej.
+    ''' </summary>
     <Fact>
-    Public Sub Koniec_czasu_robi_losowy_ruch()
+    Public Sub Koniec_czasu_robi_losowy_ruch_po_dolaczeniu()
         ja = New DrugiKomputer(port)
         Dim gra = NowaGra(True, port, czas:=1)
+        Assert.False(Czekaj(Function() Linie(gra).Count > 0, 2))
+        Assert.Equal("1", gra.Label4.Text)
+        ja.Wyslij("9991#")
         Assert.True(Czekaj(Function() Linie(gra).Count = 1))
         Dim cel = Linie(gra)(0).Item2
         Assert.True(ja.Dostal("7565#" & cel.Name))
         Assert.InRange(Math.Abs(cel.Left - Punkt(gra, "panL_64").Left), 0, 49)
         Assert.InRange(Math.Abs(cel.Top - Punkt(gra, "panL_64").Top), 0, 49)
+        Assert.DoesNotContain("9991#", gra.TextBox2.Text)
+    End Sub
+
+    ''' <summary>Losowy ruch z odbiciem (na punkt z linią) zostawia kolej, a zegar odlicza do następnego.</summary>
+    <Fact>
+    Public Sub Po_losowym_ruchu_z_odbiciem_kolejny_losowy_ruch()
+        ja = New DrugiKomputer(port)
+        Dim gra = NowaGra(True, port, czas:=1)
+        gra.GetType().GetField("ran", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(gra, New Wybor With {.Gra = gra, .Nazwa = "panL_64"})
+        Ruchy(gra, "panL_75", "panL_74")
+        Assert.True(ja.Dostal("7565#panL_64"))
+        Assert.True(Czekaj(Function() Linie(gra).Count = 4))
+        Assert.Same(Punkt(gra, "panL_64"), Linie(gra)(2).Item2)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ZamknijOkna()
         ja?.Dispose()
     End Sub
+End Class
+
+''' <summary>Losowanie ruchu w grze: wybiera podany punkt, gdy jest dozwolony, a inaczej pierwszy dozwolony.</summary>
+Friend Class Wybor
+    Inherits Random
+    Public Gra As GraSieciowa
+    Public Nazwa As String
+
+    Public Overrides Function [Next](minValue As Integer, maxValue As Integer) As Integer
+        Dim dozwolone = Pole(Of List(Of List(Of Panel)))(Gra, "listaLokalizacji").SelectMany(Function(l) l).Where(Function(p) p.Enabled And p.Visible).ToList()
+        Return Math.Max(0, dozwolone.FindIndex(Function(p) p.Name = Nazwa))
+    End Function
 End Class
