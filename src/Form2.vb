@@ -86,10 +86,10 @@ Public Class Form2
     End Sub
 
     Public Sub pan_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Clicks count only on the player's turn. odblokujPanele must run before rysujlinie
-        ' because it resets zliczaj to the neighbour count of the new point, which rysujlinie then
-        ' lowers.
-        If kolejczyja Then
+        ' Clicks count only on the player's turn and before a goal ends the game. odblokujPanele
+        ' must run before rysujlinie because it resets zliczaj to the neighbour count of the new
+        ' point, which rysujlinie then lowers.
+        If kolejczyja And KONIECGRY = False Then
 
             Dim ss As Panel = sender
             odblokujPanele(ss)
@@ -115,11 +115,12 @@ Public Class Form2
         If ra.Name = myfocuspanel.Name Then
             MessageBox.Show("Pat, " & imiegracz2.ToString & " przegrał!!", " Pat !!")
         Else
+            ' bramki_1 is the left goal, drawn in the player's colour, so reaching it wins for the
+            ' computer and ends the game.
+            If ra.Name = bramki_1.Name Then KONIECGRY = True
             odblokujPanele(ra)
             DirectCast(ra, Panel).Enabled = False
             rysujlinie(ra)
-            ' bramki_1 is the left goal, drawn in the player's colour, so reaching it wins for the
-            ' computer.
             If ra.Name = bramki_1.Name Then MsgBox("Wygrał " & imiegracz2.ToString & " !!")
         End If
     End Sub
@@ -283,6 +284,7 @@ Public Class Form2
 
     End Sub
     Public Sub pan_Click2(ByVal sender As Object, ByVal e As System.EventArgs)
+        KONIECGRY = True
         rysujlinie(sender)
         MsgBox("Wygrał " & imiegracz2.ToString & " !!")
     End Sub
@@ -521,9 +523,9 @@ Public Class Form2
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
                             kolorgracz1 = ColorDialog1.Color
                             If kolejczyja Then
-                                Label1.BackColor = Drawing.Color.FromArgb(30, kolorgracz1)
-                            Else
                                 Label1.BackColor = Drawing.Color.FromArgb(255, kolorgracz1)
+                            Else
+                                Label1.BackColor = Drawing.Color.FromArgb(30, kolorgracz1)
                             End If
                         End If
                     End With

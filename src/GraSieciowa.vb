@@ -112,7 +112,11 @@ Public Class GraSieciowa
 
     Private Sub ListenBackground()
         While Not gStopListening
-            Me.publicznyjedensocked = gListeningSocket.Accept()
+            Try
+                Me.publicznyjedensocked = gListeningSocket.Accept()
+            Catch ex As Exception
+                Exit While
+            End Try
             If publicznyjedensocked.Connected Then
                 ReceiveBackground(Me.publicznyjedensocked)
             End If
@@ -164,6 +168,7 @@ Public Class GraSieciowa
             Dim pnew As New SentOrReceivedData With {
                                          .ActualBytes = pData3
                                      }
+            test.Close()
         Catch ex As Exception
             If test.Connected Then
                 test.Close()
@@ -709,6 +714,11 @@ Public Class GraSieciowa
 
         Panel_glowny.Image = bit
         myfocuspanel = pane
+        'gol kończy grę
+        If pane Is bramki_1 Or pane Is bramki_2 Then
+            Timer2.Stop()
+            koniecgryPoddalsie = True
+        End If
 
     End Sub
     Public Sub pan_Click2(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -1027,7 +1037,7 @@ Public Class GraSieciowa
 
     Private Sub GraSieciowa_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Timer1.Stop()
-        If Not Panel5.BackgroundImage Is My.Resources.ledCornerRed Then
+        If gListening Then
             wyslijwiadomosc("@!!!!#")
         End If
         gStopListening = True

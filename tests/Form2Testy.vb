@@ -60,6 +60,7 @@ Public Class Form2Testy
 
     <Theory>
     <InlineData("panL_5^3^ panL_3^3^ panL_1^3^ panL_1^4^", "Wygrał Komputer !!")>
+    <InlineData("panL_5^3^ panL_3^3^ panL_1^3^ gol1", "Wygrał Komputer !!")>
     <InlineData("panL_7^3^ panL_7^2^ panL_7^1^ panL_7^0^ panL_7^1^ panL_8^0^ panL_9^1^ panL_9^2^ panL_9^3^ panL_7^3^ panL_8^2^ panL_9^3^ panL_9^2^ panL_10^1^ panL_9^0^ panL_10^1^ panL_10^2^ panL_10^3^ panL_11^3^ gol2", "Wygrał Gracz 1 !!")>
     <InlineData("panL_5^5^ panL_4^5^ panL_4^4^ panL_3^3^ panL_2^3^ panL_1^3^ panL_2^2^", "Pat, Komputer przegrał!!")>
     Public Sub Partia_do_konca(ruchy As String, koniec As String)
@@ -71,6 +72,12 @@ Public Class Form2Testy
             Assert.Equal(koniec, d.Komunikaty.Last())
             Assert.False(d.Komunikaty.Take(d.Komunikaty.Count - 1).Any(Function(k) k.StartsWith("Wygrał") Or k.StartsWith("Pat")))
             SprawdzLinie(f)
+            'po końcu partii kliknięcia nie rysują już linii
+            Dim ile = Linie(f).Count
+            For Each p In f.Panel_glowny.Controls.OfType(Of Panel)().Where(Function(x) x.Enabled And x.Visible).ToList()
+                Zdarzenie(p, "OnClick", EventArgs.Empty)
+            Next
+            Assert.Equal(ile, Linie(f).Count)
         End Using
     End Sub
 

@@ -49,6 +49,11 @@ Public Class SiecTesty
             Dim gra = NowaGra(True, port)
             Ruchy(gra, "panL_54", "panL_44", "panL_34", "panL_24", "panL_14", "gol1")
             Assert.Equal({"Wygrał Ola !!"}, d.Komunikaty)
+            'po golu kliknięcia nie rysują już linii
+            For Each p In gra.Panel_glowny.Controls.OfType(Of Panel)().Where(Function(x) x.Enabled And x.Visible).ToList()
+                Zdarzenie(p, "OnClick", EventArgs.Empty)
+            Next
+            Assert.Equal(6, Linie(gra).Count)
         End Using
     End Sub
 
@@ -104,16 +109,23 @@ Public Class SiecTesty
         End Using
     End Sub
 
-    <Fact>
-    Public Sub Wyjscie_przeciwnika_i_zamkniecie_okna()
+    ''' <summary>Zamknięcie okna wysyła drugiemu komputerowi "@!!!!#"; gdy to drugi komputer wyszedł, czat się wyłącza.</summary>
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub Wyjscie_przeciwnika_i_zamkniecie_okna(przeciwnikWychodzi As Boolean)
         ja = New DrugiKomputer(port)
         Using d As New Dialogi
             Dim gra = NowaGra(True, port)
-            ja.Wyslij("@!!!!#")
-            Assert.True(Czekaj(Function() d.Komunikaty.Contains("Gracz Ola opuścił grę.")))
-            Assert.False(gra.Button2.Enabled Or gra.TextBox3.Enabled)
-            gra.Close()
-            Assert.True(ja.Dostal("@!!!!#"))
+            If przeciwnikWychodzi Then
+                ja.Wyslij("@!!!!#")
+                Assert.True(Czekaj(Function() d.Komunikaty.Contains("Gracz Ola opuścił grę.")))
+                Assert.False(gra.Button2.Enabled Or gra.TextBox3.Enabled)
+                gra.Close()
+            Else
+                gra.Close()
+                Assert.True(ja.Dostal("@!!!!#"))
+            End If
             Assert.True(Form2Testy.Menu().Visible)
         End Using
     End Sub
