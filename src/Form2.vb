@@ -93,8 +93,8 @@ Public Class Form2
 
             Dim ss As Panel = sender
             odblokujPanele(ss)
-            DirectCast(sender, Panel).Enabled = False
-            rysujlinie(sender)
+            ss.Enabled = False
+            rysujlinie(ss)
         End If
     End Sub
 
@@ -119,7 +119,7 @@ Public Class Form2
             ' computer and ends the game.
             If ra.Name = bramki_1.Name Then KONIECGRY = True
             odblokujPanele(ra)
-            DirectCast(ra, Panel).Enabled = False
+            ra.Enabled = False
             rysujlinie(ra)
             If ra.Name = bramki_1.Name Then MsgBox("Wygrał " & imiegracz2.ToString & " !!")
         End If

@@ -85,11 +85,9 @@ Public Class GraSieciowa
                 Dim pEP As New IPEndPoint(IPAddress.Any, gport)
                 Me.gListeningSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
                 Me.gListeningSocket.Bind(pEP)
-                Dim pCount As Integer = 1000
-                Me.gListeningSocket.Listen(pCount)
+                Me.gListeningSocket.Listen(1000)
             Else
-                Dim New_Count As Integer = 1000
-                Me.gListeningSocket.Listen(New_Count)
+                Me.gListeningSocket.Listen(1000)
             End If
 
 
@@ -159,15 +157,11 @@ Public Class GraSieciowa
         Dim pSentOrReceivedData As New SentOrReceivedData With {
                                     .ActualBytes = pData
                                 }
-        Dim pData3 As Byte() = pData
         ReportDoneReceiving_CrossThread(pSentOrReceivedData)
 
 
         Try
-            test.Send(pData3)
-            Dim pnew As New SentOrReceivedData With {
-                                         .ActualBytes = pData3
-                                     }
+            test.Send(pData)
             test.Close()
         Catch ex As Exception
             If test.Connected Then
@@ -211,13 +205,11 @@ Public Class GraSieciowa
 
     Private Sub ReportDoneReceiving(pArg As Object)
         ' unbox
-        Dim s As Object = pArg
         Dim pReceived As SentOrReceivedData = Nothing
         If pArg Is Nothing Then
-            Dim pX As New SentOrReceivedData
-            pReceived = pX
+            pReceived = New SentOrReceivedData
         Else
-            pReceived = CType(s, SentOrReceivedData)
+            pReceived = CType(pArg, SentOrReceivedData)
         End If
         Dim pData As Byte() = pReceived.ActualBytes
         Dim pCharBuff(ascii.GetCharCount(pData, 0, pData.Length) - 1) As Char
@@ -376,7 +368,6 @@ Public Class GraSieciowa
         Dim pIpAddr As IPAddress = IPAddress.Parse(adresIpKlienta)
         Dim pEP As New IPEndPoint(pIpAddr, gport)
         Dim pTimeOutInMS As Integer = 500
-        Dim pBufSize As Integer = 1024
 
         Using pSocket As New Socket(AddressFamily.InterNetwork,
                                     SocketType.Stream,
@@ -477,12 +468,11 @@ Public Class GraSieciowa
             Return Nothing
         End If
 
-        Dim pTestAddr As IPAddress = Nothing
-        If Not IPAddress.TryParse(pIp, pTestAddr) Then
+        Dim pIpAddr As IPAddress = Nothing
+        If Not IPAddress.TryParse(pIp, pIpAddr) Then
             Return Nothing
         End If
 
-        Dim pIpAddr As IPAddress = IPAddress.Parse(pIp)
         Dim pEP As New IPEndPoint(pIpAddr, pPort)
         Dim pTimeOutInMS As Integer = 500
         Dim pBufSize As Integer = 1024

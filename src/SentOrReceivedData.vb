@@ -1,7 +1,3 @@
-Imports System
-Imports System.IO.Ports
-Imports System.Security.Permissions
-Imports Microsoft.Win32.SafeHandles
 ''' <summary>
 ''' Copies of this structure share one byte array, not separate bytes.
 ''' </summary>
