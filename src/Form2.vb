@@ -322,14 +322,14 @@ Public Class Form2
         g.DrawLine(myMainBoisko, Panel_glowny.Width - 49, (wysokosc + 1 - srodek) * 49, Panel_glowny.Width - 49, (wysokosc + 1) * 49)
 
         'rysowanie bramek
-        Dim bramkaP As New Pen(kolorgracz1, 3)
-        g.DrawLine(bramkaP, 0, srodek * 49, 49, srodek * 49)
-        g.DrawLine(bramkaP, 0, (srodek + 2) * 49, 49, (srodek + 2) * 49)
-        g.DrawLine(bramkaP, 2, srodek * 49, 2, (srodek + 2) * 49)
-        Dim bramkaL As New Pen(kolorgracz2, 3)
-        g.DrawLine(bramkaL, Panel_glowny.Width - 49, srodek * 49, Panel_glowny.Width, srodek * 49)
-        g.DrawLine(bramkaL, Panel_glowny.Width - 49, (srodek + 2) * 49, Panel_glowny.Width, (srodek + 2) * 49)
-        g.DrawLine(bramkaL, Panel_glowny.Width - 3, srodek * 49, Panel_glowny.Width - 3, (srodek + 2) * 49)
+        Dim bramkaL As New Pen(kolorgracz1, 3)
+        g.DrawLine(bramkaL, 0, srodek * 49, 49, srodek * 49)
+        g.DrawLine(bramkaL, 0, (srodek + 2) * 49, 49, (srodek + 2) * 49)
+        g.DrawLine(bramkaL, 2, srodek * 49, 2, (srodek + 2) * 49)
+        Dim bramkaP As New Pen(kolorgracz2, 3)
+        g.DrawLine(bramkaP, Panel_glowny.Width - 49, srodek * 49, Panel_glowny.Width, srodek * 49)
+        g.DrawLine(bramkaP, Panel_glowny.Width - 49, (srodek + 2) * 49, Panel_glowny.Width, (srodek + 2) * 49)
+        g.DrawLine(bramkaP, Panel_glowny.Width - 3, srodek * 49, Panel_glowny.Width - 3, (srodek + 2) * 49)
         'rysowanie linii na srodku
         Dim srodekszerokiego As Integer = Math.Ceiling(szerokosc / 2)
         g.DrawLine(myMainBoisko, srodekszerokiego * 49, 0, srodekszerokiego * 49, (wysokosc + 1) * 49)

@@ -38,12 +38,12 @@ Public Class GraSieciowa
     Private naStarcie As Double = 0
     Dim myfocuspanel As Panel
     Dim defaultEX As Integer = -1
-    Private publicznyjedensocked As Socket
+    Private przyjetySocket As Socket
     'soket sieciowy
     Private gSocket As Socket = Nothing
     'kodowanie
-    Private ascii As Encoding = Encoding.Default
-    Private unicode As Encoding = Encoding.Default
+    Private kodowanieOdbioru As Encoding = Encoding.Default
+    Private kodowanieWysylania As Encoding = Encoding.Default
     Private granaczas As Boolean = False
     Dim blokada As Boolean = False
     Dim gracz As Boolean = True
@@ -51,7 +51,7 @@ Public Class GraSieciowa
     Private zliczaj As Integer
     Private imiegracz1 As String = "Gracz 1"
     Private imiegracz2 As String = "Gracz 2"
-    Dim test As Integer = 0
+    Dim bledyPolaczenia As Integer = 0
     Dim ran As New Random()
 
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
@@ -111,21 +111,21 @@ Public Class GraSieciowa
     Private Sub ListenBackground()
         While Not gStopListening
             Try
-                Me.publicznyjedensocked = gListeningSocket.Accept()
+                Me.przyjetySocket = gListeningSocket.Accept()
             Catch ex As Exception
                 Exit While
             End Try
-            If publicznyjedensocked.Connected Then
-                ReceiveBackground(Me.publicznyjedensocked)
+            If przyjetySocket.Connected Then
+                ReceiveBackground(Me.przyjetySocket)
             End If
         End While
         gListeningSocket.Close()
         gListening = False
     End Sub
 
-    Private Sub ReceiveBackground(test As Socket)
+    Private Sub ReceiveBackground(pSocket As Socket)
 
-        With test
+        With pSocket
             .ReceiveTimeout = 500
         End With
         Dim pBufSize As Integer = 1024
@@ -133,20 +133,20 @@ Public Class GraSieciowa
         Dim pLength As Integer = 0
 
         Try
-            pLength = test.Receive(pDataBuf, 0, pBufSize, SocketFlags.None)
+            pLength = pSocket.Receive(pDataBuf, 0, pBufSize, SocketFlags.None)
         Catch ex As Exception
 
-            If test.Connected Then
-                test.Close()
+            If pSocket.Connected Then
+                pSocket.Close()
             End If
             Exit Sub
 
         End Try
 
 
-        If pLength < 1 OrElse Not test.Connected Then
-            If test.Connected Then
-                test.Close()
+        If pLength < 1 OrElse Not pSocket.Connected Then
+            If pSocket.Connected Then
+                pSocket.Close()
             End If
             Exit Sub
         End If
@@ -161,11 +161,11 @@ Public Class GraSieciowa
 
 
         Try
-            test.Send(pData)
-            test.Close()
+            pSocket.Send(pData)
+            pSocket.Close()
         Catch ex As Exception
-            If test.Connected Then
-                test.Close()
+            If pSocket.Connected Then
+                pSocket.Close()
             End If
         End Try
 
@@ -212,8 +212,8 @@ Public Class GraSieciowa
             pReceived = CType(pArg, SentOrReceivedData)
         End If
         Dim pData As Byte() = pReceived.ActualBytes
-        Dim pCharBuff(ascii.GetCharCount(pData, 0, pData.Length) - 1) As Char
-        ascii.GetChars(pData, 0, pData.Length, pCharBuff, 0)
+        Dim pCharBuff(kodowanieOdbioru.GetCharCount(pData, 0, pData.Length) - 1) As Char
+        kodowanieOdbioru.GetChars(pData, 0, pData.Length, pCharBuff, 0)
 
         Dim pStringData As String = New String(pCharBuff)
 
@@ -384,7 +384,7 @@ Public Class GraSieciowa
             End If
 
             pSocket.SendTimeout = pTimeOutInMS
-            pSocket.Send(Me.unicode.GetBytes(msg))
+            pSocket.Send(Me.kodowanieWysylania.GetBytes(msg))
 
             pSocket.ReceiveTimeout = pTimeOutInMS
 
@@ -423,10 +423,10 @@ Public Class GraSieciowa
             Dim uzyskaneDane As Byte()
 
 
-            uzyskaneDane = ConnectSendReceive(unicode.GetBytes("9991" & "#"), adresIpKlienta, gport)
+            uzyskaneDane = ConnectSendReceive(kodowanieWysylania.GetBytes("9991" & "#"), adresIpKlienta, gport)
 
             Do While uzyskaneDane Is Nothing OrElse uzyskaneDane.Length <= 0
-                uzyskaneDane = ConnectSendReceive(unicode.GetBytes("9991" & "#"), adresIpKlienta, gport)
+                uzyskaneDane = ConnectSendReceive(kodowanieWysylania.GetBytes("9991" & "#"), adresIpKlienta, gport)
 
             Loop
 
@@ -571,13 +571,13 @@ Public Class GraSieciowa
         Dim cl As Color
         If Not listaLokalizacjiaSpecjalna.Contains(pane) Then
 
-            Dim czyisttt As Boolean = True
+            Dim czyWolny As Boolean = True
             For p = 0 To listaLini.Count - 1
                 If listaLini(p).Item1.Name = pane.Name Or listaLini(p).Item2.Name = pane.Name Then
-                    czyisttt = False
+                    czyWolny = False
                 End If
             Next
-            If czyisttt = True Then
+            If czyWolny = True Then
 
                 If kolejczyja Then
                     kolejczyja = False
@@ -650,10 +650,10 @@ Public Class GraSieciowa
             p1 = New Pen(kolorGracz2, 2)
             cl = kolorGracz2
         End If
-        For other = 0 To listaLini.Count - 1
+        For n = 0 To listaLini.Count - 1
 
 
-            g.DrawLine(p1, listaLini(other).Item1.Location.X + 5, listaLini(other).Item1.Location.Y + 5, listaLini(other).Item2.Location.X + 5, listaLini(other).Item2.Location.Y + 5)
+            g.DrawLine(p1, listaLini(n).Item1.Location.X + 5, listaLini(n).Item1.Location.Y + 5, listaLini(n).Item2.Location.X + 5, listaLini(n).Item2.Location.Y + 5)
 
         Next
 
@@ -740,8 +740,8 @@ Public Class GraSieciowa
         Dim p As New Pen(Color.FromArgb(191, 218, 229), 1)
 
         Dim zewn As New Pen(Color.White, 3)
-        Dim San As New SolidBrush(Color.MediumSeaGreen)
-        g.FillRectangle(San, New Rectangle(0, 0, bit.Width, bit.Height))
+        Dim trawnik As New SolidBrush(Color.MediumSeaGreen)
+        g.FillRectangle(trawnik, New Rectangle(0, 0, bit.Width, bit.Height))
 
         For k As Integer = 0 To szerokosc + 1
             For m As Integer = 0 To wysokosc + 1
@@ -767,12 +767,12 @@ Public Class GraSieciowa
         g.DrawLine(ram2, Panel_glowny.Width - 49, pozycja * 49, Panel_glowny.Width, pozycja * 49)
         g.DrawLine(ram2, Panel_glowny.Width - 49, (pozycja + 2) * 49, Panel_glowny.Width, (pozycja + 2) * 49)
         g.DrawLine(ram2, Panel_glowny.Width - 3, pozycja * 49, Panel_glowny.Width - 3, (pozycja + 2) * 49)
-        Dim NowaPozycja As Integer = Math.Ceiling(Me.szerokosc / 2)
+        Dim srodekszerokiego As Integer = Math.Ceiling(Me.szerokosc / 2)
 
-        g.DrawLine(zewn, NowaPozycja * 49, 0, NowaPozycja * 49, (wysokosc + 1) * 49)
+        g.DrawLine(zewn, srodekszerokiego * 49, 0, srodekszerokiego * 49, (wysokosc + 1) * 49)
         If CheckBox2.Checked Then
 
-            g.DrawEllipse(zewn, NowaPozycja * 49 - 40, (pozycja + 1) * 49 - 40, 80, 80)
+            g.DrawEllipse(zewn, srodekszerokiego * 49 - 40, (pozycja + 1) * 49 - 40, 80, 80)
 
 
             g.DrawLine(zewn, 49, 147, 98, 147)
@@ -803,10 +803,10 @@ Public Class GraSieciowa
     Private Sub generujPaneleGlowne()
 
         For k As Integer = 1 To szerokosc
-            Dim pjz As New List(Of Panel)
+            Dim kolumna As New List(Of Panel)
             For i As Integer = 0 To wysokosc + 1
-                Dim ps As New Panel
-                With ps
+                Dim pane As New Panel
+                With pane
                     .Location = New Point(k * 49 - 5, i * 49 - 5)
                     .Size = New Size(20, 20)
                     .BackColor = Color.Transparent
@@ -819,35 +819,35 @@ Public Class GraSieciowa
 
                     If i = Math.Ceiling((wysokosc) / 2) Then
                         g.FillEllipse(pola, New Rectangle(k * 49 - 5, i * 49 - 5, 10, 10))
-                        pjz.Add(ps)
+                        kolumna.Add(pane)
 
                     Else
                         If (k = 1 And i = 0) Or (k = 1 And i = wysokosc + 1) Or (k = szerokosc And i = 0) Or (k = szerokosc And i = wysokosc + 1) Then
-                            ps.Visible = False
+                            pane.Visible = False
 
                         End If
                         g.FillEllipse(aut, New Rectangle(k * 49 - 5, i * 49 - 5, 10, 10))
-                        listaLokalizacjiaSpecjalna.Add(ps)
-                        pjz.Add(ps)
+                        listaLokalizacjiaSpecjalna.Add(pane)
+                        kolumna.Add(pane)
                     End If
                 Else
                     g.FillEllipse(pola, New Rectangle(k * 49 - 5, i * 49 - 5, 10, 10))
-                    pjz.Add(ps)
+                    kolumna.Add(pane)
                 End If
                 If k = 1 Or k = szerokosc Or i = 0 Or i = wysokosc + 1 Then
                     If i = Math.Ceiling((wysokosc) / 2) Or i = Math.Ceiling((wysokosc) / 2) - 1 Or i = Math.Ceiling((wysokosc) / 2) + 1 Then
                         If k = 1 Then
-                            miejscaSpecjalnePrzyPramce_lewa.Add(ps)
+                            miejscaSpecjalnePrzyPramce_lewa.Add(pane)
                         Else
-                            miejscaSpecjalnePrzyPramce_prawa.Add(ps)
+                            miejscaSpecjalnePrzyPramce_prawa.Add(pane)
                         End If
 
                     End If
                 End If
 
-                Panel_glowny.Controls.Add(ps)
+                Panel_glowny.Controls.Add(pane)
             Next
-            listaLokalizacji.Add(pjz)
+            listaLokalizacji.Add(kolumna)
 
         Next
 
@@ -885,16 +885,16 @@ Public Class GraSieciowa
 
     Private Sub odblokujPanele(ByRef WybranyPanel As Panel)
 
-        Dim forr As Integer = 0
-        Dim fork As Integer = 0
+        Dim xx As Integer = 0
+        Dim yy As Integer = 0
         zliczaj = 0
 
         For k As Integer = 0 To listaLokalizacji.Count - 1
             For m As Integer = 0 To listaLokalizacji(k).Count - 1
                 If listaLokalizacji(k)(m).Name = WybranyPanel.Name Then
 
-                    forr = k
-                    fork = m
+                    xx = k
+                    yy = m
                 End If
             Next
         Next
@@ -902,8 +902,8 @@ Public Class GraSieciowa
         For k As Integer = 0 To listaLokalizacji.Count - 1
 
             For m As Integer = 0 To listaLokalizacji(k).Count - 1
-                If k >= (forr - 1) And k <= forr + 1 Then
-                    If m >= (fork - 1) And m <= fork + 1 Then
+                If k >= (xx - 1) And k <= xx + 1 Then
+                    If m >= (yy - 1) And m <= yy + 1 Then
 
                         listaLokalizacji(k)(m).Enabled = True
                         zliczaj += 1
@@ -937,9 +937,9 @@ Public Class GraSieciowa
             kols = kolorGracz2
         End If
 
-        For other = 0 To listaLini.Count - 1
+        For n = 0 To listaLini.Count - 1
 
-            g.DrawLine(p1, listaLini(other).Item1.Location.X + 4, listaLini(other).Item1.Location.Y + 4, listaLini(other).Item2.Location.X + 4, listaLini(other).Item2.Location.Y + 4)
+            g.DrawLine(p1, listaLini(n).Item1.Location.X + 4, listaLini(n).Item1.Location.Y + 4, listaLini(n).Item2.Location.X + 4, listaLini(n).Item2.Location.Y + 4)
         Next
 
 
@@ -983,16 +983,16 @@ Public Class GraSieciowa
         Panel_glowny.Image = bit
 
         If naStarcie = -1 Then
-            Dim os As New SolidBrush(Color.White)
-            g.FillEllipse(os, New Rectangle(myfocuspanel.Location.X, myfocuspanel.Location.Y, 10, 10))
+            Dim pedzel As New SolidBrush(Color.White)
+            g.FillEllipse(pedzel, New Rectangle(myfocuspanel.Location.X, myfocuspanel.Location.Y, 10, 10))
             myfocuspanel.Enabled = False
         End If
     End Sub
     Private Sub CheckBox1_CheckedChanged(sender As Object, e As System.EventArgs) Handles CheckBox1.CheckedChanged
         If naStarcie = -1 Then
             RysujBoisko()
-            Dim os As New SolidBrush(Color.White)
-            g.FillEllipse(os, New Rectangle(myfocuspanel.Location.X, myfocuspanel.Location.Y, 10, 10))
+            Dim pedzel As New SolidBrush(Color.White)
+            g.FillEllipse(pedzel, New Rectangle(myfocuspanel.Location.X, myfocuspanel.Location.Y, 10, 10))
             myfocuspanel.Enabled = False
         End If
     End Sub
@@ -1001,8 +1001,8 @@ Public Class GraSieciowa
         If naStarcie = -1 Then
 
             RysujBoisko()
-            Dim os As New SolidBrush(Color.White)
-            g.FillEllipse(os, New Rectangle(myfocuspanel.Location.X, myfocuspanel.Location.Y, 10, 10))
+            Dim pedzel As New SolidBrush(Color.White)
+            g.FillEllipse(pedzel, New Rectangle(myfocuspanel.Location.X, myfocuspanel.Location.Y, 10, 10))
             myfocuspanel.Enabled = False
         End If
     End Sub
@@ -1014,8 +1014,8 @@ Public Class GraSieciowa
     Private Sub CheckBox3_CheckedChanged(sender As Object, e As System.EventArgs) Handles CheckBox3.CheckedChanged
         If naStarcie = -1 Then
             RysujBoisko()
-            Dim os As New SolidBrush(Color.White)
-            g.FillEllipse(os, New Rectangle(myfocuspanel.Location.X, myfocuspanel.Location.Y, 10, 10))
+            Dim pedzel As New SolidBrush(Color.White)
+            g.FillEllipse(pedzel, New Rectangle(myfocuspanel.Location.X, myfocuspanel.Location.Y, 10, 10))
             myfocuspanel.Enabled = False
         End If
     End Sub
@@ -1041,15 +1041,15 @@ Public Class GraSieciowa
 
         Dim uzyskaneDane As Byte() = ConnectSendReceive(System.Text.Encoding.UTF8.GetBytes("%1"), adresIpKlienta, gport)
         If uzyskaneDane Is Nothing Then
-            If test = 0 Then
+            If bledyPolaczenia = 0 Then
                 Panel5.BackgroundImage = My.Resources.ledCornerOrange
-                test += 1
+                bledyPolaczenia += 1
             Else
                 Panel5.BackgroundImage = My.Resources.ledCornerRed
             End If
 
         Else
-            test = 0
+            bledyPolaczenia = 0
             Panel5.BackgroundImage = My.Resources.ledCornerGreen
         End If
     End Sub
